@@ -36,6 +36,7 @@ Public Class SpreadSheetEditor
 
     Public Sub New(ByVal DT As DataTable, Optional DisplayFontName As String = "Arial", Optional doc As Rhino.RhinoDoc = Nothing, Optional TextHeight As Double = 10, Optional TitleRowMode As RhinoTable.TableClass.TitleRowOpt = 0)
         InitializeComponent()
+        Me._doc = doc
         Me._TableMode = SpreadSheetEditorMode.Edition
         ' The caller's table is edited in place and is not copied, so row, column and title
         ' changes reach it even when the dialog is cancelled.
