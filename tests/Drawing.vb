@@ -22,6 +22,13 @@ Public Module Drawing
         Return filePath
     End Function
 
+    ''' <summary>A copy of the two-sheet spreadsheet beside the drawing.</summary>
+    Public Function WriteBook(doc As RhinoDoc) As String
+        Dim book = Path.Combine(Path.GetDirectoryName(doc.Path), "book.xlsx")
+        File.Copy("two-sheets.xlsx", book)
+        Return book
+    End Function
+
     ''' <summary>Draws the table of dataFile as a block linked to linkedFile, as the plug-in's table commands leave it.</summary>
     Public Function DrawTable(doc As RhinoDoc, dataFile As String, Optional linkedFile As String = Nothing, Optional sheet As Integer = 0, Optional corner As TableClass.CornerLocation = 0, Optional title As TableClass.TitleRowOpt = 0, Optional style As DimensionStyle = Nothing, Optional place As Plane? = Nothing) As InstanceObject
         Dim data = TableTools.ReadTableFile(dataFile, ";", True, sheet)

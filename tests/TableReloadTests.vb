@@ -58,8 +58,7 @@ Public Class TableReloadTests
     <Fact>
     Public Sub AnUnreadableFileKeepsItsBlockAndIsReported()
         Dim doc = NewDrawing()
-        Dim book = Path.Combine(Path.GetDirectoryName(doc.Path), "book.xlsx")
-        File.Copy("two-sheets.xlsx", book)
+        Dim book = WriteBook(doc)
         Dim old = DrawTable(doc, book)
         File.WriteAllText(book, "not a spreadsheet")
 
@@ -70,8 +69,7 @@ Public Class TableReloadTests
     <Fact>
     Public Sub ReadsTheLinkedSheetOfASpreadsheet()
         Dim doc = NewDrawing()
-        Dim book = Path.Combine(Path.GetDirectoryName(doc.Path), "book.xlsx")
-        File.Copy("two-sheets.xlsx", book)
+        Dim book = WriteBook(doc)
         DrawTable(doc, WriteFile(doc, "old.csv", "old"), linkedFile:=book, sheet:=1)
 
         Reload("")
