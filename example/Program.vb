@@ -42,7 +42,7 @@ Module Program
             Console.Write("Command: ")
             Dim name = Console.ReadLine()
             If String.IsNullOrWhiteSpace(name) Then Return 0
-            RhinoApp.RunScript(name, True)
+            RhinoApp.RunScript(name)
             ListTables(doc)
         Loop
     End Function

@@ -51,7 +51,7 @@ Public Module Drawing
         Console.SetIn(New StringReader(answer & vbLf))
         Console.SetOut(output)
         Try
-            RhinoApp.RunScript(Command.EnglishName, True)
+            RhinoApp.RunScript(Command.EnglishName)
         Finally
             Console.SetOut(runnerOutput)
         End Try

@@ -40,7 +40,7 @@ Namespace Rhino
         End Sub
 
         ''' <summary>Runs the loaded command whose English name is given, on the active document.</summary>
-        Public Shared Function RunScript(script As String, echo As Boolean) As Boolean
+        Public Shared Function RunScript(script As String) As Boolean
             Dim command = Rhino.Commands.Command.Loaded.Find(Function(c) c.EnglishName.Equals(script.Trim(), StringComparison.OrdinalIgnoreCase))
             If command Is Nothing Then
                 Console.WriteLine("Unknown command: {0}", script)
