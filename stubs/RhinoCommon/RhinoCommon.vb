@@ -169,7 +169,6 @@ Namespace Rhino.DocObjects
     ''' <summary>A block definition: its geometry is in the block's own space.</summary>
     Public Class InstanceDefinition
         Inherits Runtime.CommonObject
-        Public Property Name As String
         Public ReadOnly Property Geometry As New List(Of GeometryBase)
     End Class
 

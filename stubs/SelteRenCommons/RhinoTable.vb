@@ -110,7 +110,7 @@ Namespace SelteRenCommons_Table_RH6.SelteRen.RhinoTable
         ''' style, and inserts it on plane. A linked table's block keeps the file's path, absolute and
         ''' relative to the drawing's folder, and its sheet. Gives back the block reference's id.</summary>
         Public Function Draw(plane As Plane, linked As Boolean, serializedData As String, selectTable As Boolean, filePath As String, sheetIndex As Integer) As Guid
-            Dim definition As New InstanceDefinition With {.Name = "Table " & Guid.NewGuid().ToString()}
+            Dim definition As New InstanceDefinition()
             definition.Geometry.AddRange(geometry)
             definition.SetUserString(DataKey, serializedData)
             definition.SetUserString(DimStyleKey, dimStyle.Name)
