@@ -14,6 +14,8 @@ Public Class SpreadSheetEditor
 
     Private _doc As Rhino.RhinoDoc = Nothing
 
+    Private _givenContent As DataTable = Nothing
+
     Public Property TableMode As SpreadSheetEditorMode = SpreadSheetEditorMode.Edition
 
     Public Property TableContent As DataTable = New DataTable
@@ -38,15 +40,16 @@ Public Class SpreadSheetEditor
         InitializeComponent()
         Me._doc = doc
         Me._TableMode = SpreadSheetEditorMode.Edition
-        ' The caller's table is edited in place and is not copied, so row, column and title
-        ' changes reach it even when the dialog is cancelled.
+        ' The caller's table is edited in place; the copy kept here puts it back on Cancel.
         Me._TableContent = DT
+        Me._givenContent = DT.Copy()
         ' The combo has three items, so TitleRowMode must be 0 to 2 or setting SelectedIndex
         ' throws.
         Me.ComboBoxTitleMode.SelectedIndex = TitleRowMode
         ComboBoxFont.Items.AddRange(RhinoTable.TableTools.GetWindowsFontNames.ToArray)
         Try
             ComboBoxFont.SelectedItem = DisplayFontName
+            If ComboBoxFont.SelectedIndex < 0 Then ComboBoxFont.SelectedIndex = 0
         Catch ex As Exception
             ComboBoxFont.SelectedIndex = 0
         End Try
@@ -67,6 +70,7 @@ Public Class SpreadSheetEditor
         ComboBoxFont.Items.AddRange(RhinoTable.TableTools.GetWindowsFontNames.ToArray)
         Try
             ComboBoxFont.SelectedItem = DisplayFontName
+            If ComboBoxFont.SelectedIndex < 0 Then ComboBoxFont.SelectedIndex = 0
         Catch ex As Exception
             ComboBoxFont.SelectedIndex = 0
         End Try
@@ -111,7 +115,7 @@ Public Class SpreadSheetEditor
     Private Sub ButtonRemoveRow_Click(sender As Object, e As EventArgs) Handles ButtonRemoveRow.Click
         If MyDataGridView.SelectedCells.Count = 1 Then
             TableContent.Rows.RemoveAt(MyDataGridView.SelectedCells.Item(0).RowIndex)
-        Else
+        ElseIf TableContent.Rows.Count > 0 Then
             TableContent.Rows.RemoveAt(TableContent.Rows.Count - 1)
         End If
     End Sub
@@ -134,15 +138,21 @@ Public Class SpreadSheetEditor
     Private Sub ButtonRemoveColumn_Click(sender As Object, e As EventArgs) Handles ButtonRemoveColumn.Click
         If MyDataGridView.SelectedCells.Count = 1 Then
             TableContent.Columns.RemoveAt(MyDataGridView.SelectedCells.Item(0).ColumnIndex)
-        Else
+        ElseIf TableContent.Columns.Count > 0 Then
             TableContent.Columns.RemoveAt(TableContent.Columns.Count - 1)
         End If
     End Sub
 
     Private Sub SpreadSheetEditor_Close(sender As Object, e As EventArgs) Handles MyBase.FormClosing
         ' This commits a cell still being edited into TableContent before the caller reads it.
-        ' FormClosing runs for OK, Cancel and the window's close box.
+        ' FormClosing runs for OK, Cancel and the window's close box; all but OK put the caller's
+        ' table back as it was given.
         MyDataGridView.EndEdit()
+        If Me.DialogResult <> DialogResult.OK AndAlso _givenContent IsNot Nothing Then
+            TableContent.Reset()
+            TableContent.Merge(_givenContent)
+            TableContent.TableName = _givenContent.TableName
+        End If
     End Sub
 
     Private Sub ButtonCancel_Click(sender As Object, e As EventArgs) Handles ButtonCancel.Click
@@ -184,6 +194,7 @@ Public Class SpreadSheetEditor
             ' start of the file.
             File.WriteAllText(saveFileDialog1.FileName, SelteRen.DatasetConverters.DataTableToCsv(TableContent, ";", False, False), Encoding.UTF8)
         End If
+        saveFileDialog1.Dispose()
     End Sub
 
     Private Sub TextBoxTitle_TextChanged(sender As Object, e As EventArgs) Handles TextBoxTitle.TextChanged
@@ -193,6 +204,8 @@ Public Class SpreadSheetEditor
 
     Private Sub ComboBoxFont_TextChanged(sender As Object, e As EventArgs) Handles ComboBoxFont.TextChanged
         ' The grid always shows text at size 12. The chosen height is only stored, not displayed.
+        ' Text that is no listed font, such as a name being typed, changes nothing.
+        If Not ComboBoxFont.Items.Contains(ComboBoxFont.Text) Then Return
         MyDataGridView.Font = New Drawing.Font(ComboBoxFont.Text, 12)
         _DisplayFontName = ComboBoxFont.Text
     End Sub

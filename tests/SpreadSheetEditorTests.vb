@@ -77,6 +77,11 @@ Public Class SpreadSheetEditorTests
             editor.ButtonRemoveRow.PerformClick()
             Assert.Equal({"a;;c", "d;;f"}, Cells(data))
         End Using
+        Using editor = Shown(New Global.Table.SpreadSheetEditor(0, 0, doc:=NewDrawing()))
+            editor.ButtonRemoveRow.PerformClick()
+            editor.ButtonRemoveColumn.PerformClick()
+            Assert.Equal(0, editor.TableContent.Columns.Count)
+        End Using
     End Sub
 
     <Fact>
@@ -116,17 +121,20 @@ Public Class SpreadSheetEditorTests
     End Sub
 
     <Fact>
-    Public Sub OkAndCancelCloseTheDialogAndCommitTheCellBeingEdited()
+    Public Sub OkCommitsTheCellBeingEditedAndCancelPutsTheTableBack()
         For Each button In {"OK", "Cancel"}
-            Dim data = Table("a;b;c")
+            Dim data = Table("a;b;c", "d;e;f")
             Using editor = Shown(New Global.Table.SpreadSheetEditor(data, doc:=NewDrawing()))
+                editor.ButtonAddColumn.PerformClick()
+                editor.TextBoxTitle.Text = "Nuts"
                 editor.MyDataGridView.CurrentCell = editor.MyDataGridView(0, 0)
                 editor.MyDataGridView.BeginEdit(True)
                 editor.MyDataGridView.EditingControl.Text = button
                 If button = "OK" Then editor.ButtonOK.PerformClick() Else editor.ButtonCancel.PerformClick()
                 Assert.False(editor.Visible)
                 Assert.Equal(If(button = "OK", DialogResult.OK, DialogResult.Cancel), editor.DialogResult)
-                Assert.Equal(button, data.Rows(0)(0))
+                Assert.Equal(If(button = "OK", {"OK;a;b;c", ";d;e;f"}, {"a;b;c", "d;e;f"}), Cells(data))
+                Assert.Equal(If(button = "OK", "Nuts", "Parts"), data.TableName)
             End Using
         Next
     End Sub
