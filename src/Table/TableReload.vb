@@ -30,10 +30,10 @@ Public Class TableReload
 
     Protected Overrides Function RunTkCommand(ByVal doc As RhinoDoc, ByVal mode As RunMode) As Result
 
-        Dim tables As List(Of RhinoTable) = New List(Of RhinoTable)()
+        Dim tables As New List(Of RhinoTable)()
         Dim instObjs = doc.Objects.FindByObjectType(ObjectType.InstanceReference)
 
-        For i = 0 To instObjs.Length - 1 Step 1
+        For i = 0 To instObjs.Length - 1
 
             Dim instObj = TryCast(instObjs(i), InstanceObject)
             If instObj Is Nothing Then Continue For
@@ -64,11 +64,9 @@ Public Class TableReload
 
         Next
 
-        Dim tablesCount As Integer = tables.Count
-
         Dim opts As New GetOption()
         opts.AcceptNothing(True)
-        opts.SetCommandPrompt(String.Format("{0} tables will be reloaded. Continue?", tablesCount))
+        opts.SetCommandPrompt(String.Format("{0} tables will be reloaded. Continue?", tables.Count))
 
         ' Only Cancel stops the command. Enter and any option both go on to reload.
         Select Case opts.Get()
@@ -78,19 +76,19 @@ Public Class TableReload
             Case GetResult.Option
         End Select
 
-        For Each rTV In tables
+        For Each rTable In tables
 
-            Dim filePath = rTV.Instobj.Attributes.GetUserString("FilePath")
+            Dim filePath = rTable.Instobj.Attributes.GetUserString("FilePath")
             ' Same order as the filter above: the absolute path wins, and the relative path is the
             ' fallback.
-            If Not File.Exists(filePath) AndAlso Not String.IsNullOrEmpty(doc.Path) Then filePath = GetAbsolutePath(Path.GetDirectoryName(doc.Path), rTV.Instobj.Attributes.GetUserString("RelativeFilePath"))
+            If Not File.Exists(filePath) AndAlso Not String.IsNullOrEmpty(doc.Path) Then filePath = GetAbsolutePath(Path.GetDirectoryName(doc.Path), rTable.Instobj.Attributes.GetUserString("RelativeFilePath"))
 
-            Dim sheetIndex As Integer = Integer.Parse(rTV.Instobj.Attributes.GetUserString("SpreadSheetIndex"))
+            Dim sheetIndex As Integer = Integer.Parse(rTable.Instobj.Attributes.GetUserString("SpreadSheetIndex"))
             Dim corner As TableClass.CornerLocation
 
             ' A missing or unrecognised TableCorner value falls back to TopLeft.
             Try
-                corner = CType(System.Enum.Parse(GetType(TableClass.CornerLocation), rTV.Instobj.Attributes.GetUserString("TableCorner")), TableClass.CornerLocation)
+                corner = CType(System.Enum.Parse(GetType(TableClass.CornerLocation), rTable.Instobj.Attributes.GetUserString("TableCorner")), TableClass.CornerLocation)
             Catch ex As Exception
                 corner = TableClass.CornerLocation.TopLeft
             End Try
@@ -99,7 +97,7 @@ Public Class TableReload
 
             ' A missing or unrecognised TitleRow value falls back to FirstRow.
             Try
-                titleOpt = CType(System.Enum.Parse(GetType(TableClass.TitleRowOpt), rTV.Instobj.Attributes.GetUserString("TitleRow")), TableClass.TitleRowOpt)
+                titleOpt = CType(System.Enum.Parse(GetType(TableClass.TitleRowOpt), rTable.Instobj.Attributes.GetUserString("TitleRow")), TableClass.TitleRowOpt)
             Catch ex As Exception
                 titleOpt = TableClass.TitleRowOpt.FirstRow
             End Try
@@ -113,10 +111,10 @@ Public Class TableReload
             End If
 
             Dim tableObj As New TableClass(doc)
-            tableObj.ComputeTable(tableData, rTV.dimStyle, corner, titleOpt).Draw(rTV.InsertionPlane, True, tableData.Serialize(), False, filePath, sheetIndex)
+            tableObj.ComputeTable(tableData, rTable.dimStyle, corner, titleOpt).Draw(rTable.InsertionPlane, True, tableData.Serialize(), False, filePath, sheetIndex)
 
             ' The old block is deleted only after its replacement has been drawn.
-            doc.Objects.Delete(rTV.Instobj)
+            doc.Objects.Delete(rTable.Instobj)
             doc.Views.Redraw()
 
         Next
