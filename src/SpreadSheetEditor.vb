@@ -53,7 +53,7 @@ Public Class SpreadSheetEditor
         Catch ex As Exception
             ComboBoxFont.SelectedIndex = 0
         End Try
-        ' Setting Text raises TextBoxHeight_textchanged, which is what stores the height in
+        ' Setting Text raises TextBoxHeight_TextChanged, which is what stores the height in
         ' DisplayFontHeight. Both sides use the current culture's number format.
         TextBoxHeight.Text = TextHeight
         TextBoxTitle.Text = TableContent.TableName
@@ -143,7 +143,7 @@ Public Class SpreadSheetEditor
         End If
     End Sub
 
-    Private Sub SpreadSheetEditor_Close(sender As Object, e As EventArgs) Handles MyBase.FormClosing
+    Private Sub SpreadSheetEditor_FormClosing(sender As Object, e As EventArgs) Handles MyBase.FormClosing
         ' This commits a cell still being edited into TableContent before the caller reads it.
         ' FormClosing runs for OK, Cancel and the window's close box; all but OK put the caller's
         ' table back as it was given.
@@ -165,7 +165,7 @@ Public Class SpreadSheetEditor
         Me.Close()
     End Sub
 
-    Private Sub ToolStripButtonExport_Click(sender As Object, e As EventArgs) Handles ButtonExport.Click
+    Private Sub ButtonExport_Click(sender As Object, e As EventArgs) Handles ButtonExport.Click
         Dim documentName As String = "UnsavedDoc"
         Dim myDocuments As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments
         If Doc.Path IsNot Nothing AndAlso Not String.IsNullOrEmpty(Doc.Path) Then
@@ -210,7 +210,7 @@ Public Class SpreadSheetEditor
         _DisplayFontName = ComboBoxFont.Text
     End Sub
 
-    Private Sub TextBoxHeight_textchanged(sender As Object, e As EventArgs) Handles TextBoxHeight.TextChanged
+    Private Sub TextBoxHeight_TextChanged(sender As Object, e As EventArgs) Handles TextBoxHeight.TextChanged
         Dim tmpVal As Double
         ' Unparsable text keeps the last valid height and is only flagged in red.
         If Double.TryParse(s:=TextBoxHeight.Text, result:=tmpVal) Then
