@@ -36,7 +36,7 @@ Public Class SpreadSheetEditor
         End Get
     End Property
 
-    Public Sub New(ByVal DT As DataTable, Optional DisplayFontName As String = "Arial", Optional doc As Rhino.RhinoDoc = Nothing, Optional TextHeight As Double = 10, Optional TitleRowMode As RhinoTable.TableClass.TitleRowOpt = 0)
+    Public Sub New(ByVal DT As DataTable, Optional DisplayFontName As String = "Arial", Optional doc As Rhino.RhinoDoc = Nothing, Optional TextHeight As Double = 10, Optional TitleRowMode As RhinoTable.TableClass.TitleRowOpt = RhinoTable.TableClass.TitleRowOpt.Hidden)
         InitializeComponent()
         Me._doc = doc
         Me._TableMode = SpreadSheetEditorMode.Edition
@@ -60,7 +60,7 @@ Public Class SpreadSheetEditor
         InitializeDataGridView()
     End Sub
 
-    Public Sub New(Optional columnCount As Integer = 3, Optional rowCount As Integer = 3, Optional DisplayFontName As String = "Arial", Optional doc As Rhino.RhinoDoc = Nothing, Optional TableName As String = "Table", Optional TextHeight As Double = 8, Optional TitleRowMode As RhinoTable.TableClass.TitleRowOpt = 0)
+    Public Sub New(Optional columnCount As Integer = 3, Optional rowCount As Integer = 3, Optional DisplayFontName As String = "Arial", Optional doc As Rhino.RhinoDoc = Nothing, Optional TableName As String = "Table", Optional TextHeight As Double = 8, Optional TitleRowMode As RhinoTable.TableClass.TitleRowOpt = RhinoTable.TableClass.TitleRowOpt.Hidden)
         ' This call is required by the designer.
         InitializeComponent()
         Me._doc = doc
@@ -167,11 +167,11 @@ Public Class SpreadSheetEditor
 
     Private Sub ButtonExport_Click(sender As Object, e As EventArgs) Handles ButtonExport.Click
         Dim documentName As String = "UnsavedDoc"
-        Dim myDocuments As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments
-        If Doc.Path IsNot Nothing AndAlso Not String.IsNullOrEmpty(Doc.Path) Then
-            myDocuments = New FileInfo(Doc.Path).DirectoryName
+        Dim saveFolder As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+        If Not String.IsNullOrEmpty(Doc.Path) Then
+            saveFolder = New FileInfo(Doc.Path).DirectoryName
         End If
-        If Doc.Name IsNot Nothing AndAlso Not String.IsNullOrEmpty(Doc.Name) Then
+        If Not String.IsNullOrEmpty(Doc.Name) Then
             ' Replace removes ".3dm" anywhere in the name, so "plan.3dm" becomes "plan", and then
             ' "plan_Table" below.
             documentName = New FileInfo(Doc.Name).Name.Replace(".3dm", "")
@@ -182,14 +182,13 @@ Public Class SpreadSheetEditor
                     .FilterIndex = 0,
                     .Filter = "csv file (*.csv)|*.csv",
                     .Title = "Select Save Path",
-                    .InitialDirectory = myDocuments,
+                    .InitialDirectory = saveFolder,
                     .CheckFileExists = False,
                     .AddExtension = True,
                     .FileName = documentName,
                     .CheckPathExists = True
                 }
-        Dim saveResult As DialogResult = saveFileDialog1.ShowDialog(Me)
-        If saveResult = DialogResult.OK Then
+        If saveFileDialog1.ShowDialog(Me) = DialogResult.OK Then
             ' Cells are separated by semicolons, and Encoding.UTF8 writes a byte order mark at the
             ' start of the file.
             File.WriteAllText(saveFileDialog1.FileName, SelteRen.DatasetConverters.DataTableToCsv(TableContent, ";", False, False), Encoding.UTF8)
@@ -211,10 +210,10 @@ Public Class SpreadSheetEditor
     End Sub
 
     Private Sub TextBoxHeight_TextChanged(sender As Object, e As EventArgs) Handles TextBoxHeight.TextChanged
-        Dim tmpVal As Double
+        Dim height As Double
         ' Unparsable text keeps the last valid height and is only flagged in red.
-        If Double.TryParse(s:=TextBoxHeight.Text, result:=tmpVal) Then
-            _DisplayFontHeight = tmpVal
+        If Double.TryParse(TextBoxHeight.Text, height) Then
+            _DisplayFontHeight = height
             TextBoxHeight.ForeColor = Drawing.Color.Black
         Else
             TextBoxHeight.ForeColor = Drawing.Color.Red
