@@ -30,7 +30,7 @@ Public Module Drawing
     End Function
 
     ''' <summary>Draws the table of dataFile as a block linked to linkedFile, as the plug-in's table commands leave it.</summary>
-    Public Function DrawTable(doc As RhinoDoc, dataFile As String, Optional linkedFile As String = Nothing, Optional sheet As Integer = 0, Optional corner As TableClass.CornerLocation = 0, Optional title As TableClass.TitleRowOpt = 0, Optional style As DimensionStyle = Nothing, Optional place As Plane? = Nothing) As InstanceObject
+    Public Function DrawTable(doc As RhinoDoc, dataFile As String, Optional linkedFile As String = Nothing, Optional sheet As Integer = 0, Optional corner As TableClass.CornerLocation = TableClass.CornerLocation.TopLeft, Optional title As TableClass.TitleRowOpt = TableClass.TitleRowOpt.Hidden, Optional style As DimensionStyle = Nothing, Optional place As Plane? = Nothing) As InstanceObject
         Dim data = TableTools.ReadTableFile(dataFile, ";", True, sheet)
         Dim table As New TableClass(doc)
         table.ComputeTable(data, If(style, doc.DimStyles.Current), corner, title).Draw(If(place, Plane.WorldXY), True, data.Serialize(), False, If(linkedFile, dataFile), sheet)
